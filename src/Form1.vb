@@ -60,7 +60,7 @@ Public Class Form1
         End If
         ' While the add-device dialog is open, any received text fills its RFID box.
         If addDevice.Visible Then
-            addDevice.txtRFID.Text = serialRecv.TrimEnd(vbCrLf)
+            addDevice.txtRFID.Text = serialRecv.TrimEnd(vbCrLf.ToCharArray())
         End If
     End Sub
 
@@ -140,7 +140,7 @@ Public Class Form1
         ' used.
         If CheckForInternetConnection() Then
             getDate = WebBrowser1.Document.GetElementById("dd").InnerText
-            Dim dt As Date = Date.ParseExact(getDate, "dddd, MMMM d, yyyy", CultureInfo.InvariantInfo)
+            Dim dt As Date = Date.ParseExact(getDate, "dddd, MMMM d, yyyy", CultureInfo.InvariantCulture)
             getDate = dt.Month & "/" & dt.Day & "/" & dt.Year
             getTime &= WebBrowser1.Document.GetElementById("twd").InnerText
             If getTime.EndsWith("am") Then
@@ -202,9 +202,11 @@ Public Class Form1
         Dim lastSelectedIndex As Integer
         Try
             If lstDevices.SelectedIndex > 0 Then
+                ' The copy is inserted before the previous item, then the original is removed. With
+                ' item 2 of 5 selected, the copy goes to 1, and the original now sits at 3.
                 lastSelectedIndex = lstDevices.SelectedIndex - 1
                 lstDevices.Items.Insert(lastSelectedIndex, lstDevices.SelectedItem)
-                lstDevices.Items.RemoveAt(lstDevices.SelectedIndex)
+                lstDevices.Items.RemoveAt(lastSelectedIndex + 2)
                 lstDevices.SelectedIndex = lastSelectedIndex
             End If
         Catch
@@ -224,6 +226,14 @@ Public Class Form1
             End If
         Catch
         End Try
+    End Sub
+
+    Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
+        ' Each appliance goes out as "d" followed by its "name,tag" line, in list order.
+        Dim tmpstring As String
+        For Each tmpstring In lstDevices.Items
+            SendSerialData("d" & tmpstring)
+        Next
     End Sub
 
     Private Sub btnDelDevice_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelDevice.Click
