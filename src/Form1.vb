@@ -43,7 +43,7 @@ Public Class Form1
     End Sub
 
     Public Sub ShowString(ByVal myString As String)
-        serialRecv = myString
+        serialRecv &= myString
         ' A reply containing "OK" after the "GP" probe marks the open port as the base: probing
         ' stops and the connected controls are enabled.
         If serialRecv.Contains("OK") Then
@@ -58,10 +58,12 @@ Public Class Form1
             setClock.Start()
             configEnabled(True)
         End If
-        ' While the add-device dialog is open, any received text fills its RFID box.
+        ' While the add-device dialog is open, the line received so far fills its RFID box; text
+        ' can arrive in pieces, so a line ends only with its line feed.
         If addDevice.Visible Then
             addDevice.txtRFID.Text = serialRecv.TrimEnd(vbCrLf.ToCharArray())
         End If
+        If serialRecv.EndsWith(vbLf) Then serialRecv = ""
     End Sub
 
     Private Sub SerialPort1_DataReceived(ByVal sender As System.Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs) Handles SerialPort1.DataReceived
@@ -106,12 +108,13 @@ Public Class Form1
             btnConnect.Text = "Trying " & comPorts(comIndex).ToString & "..."
             SerialPort1.PortName = comPorts(comIndex).ToString
             ' Open throws while the previous attempt's port is still open, so ticks before swCOM
-            ' fires fall into the empty Catch.
+            ' fires fall into the Catch. A port that won't open is left to swCOM, which moves on.
             SerialPort1.Open()
             Thread.Sleep(200)
             SendSerialData("GP")
             swCOM.Start()
         Catch
+            If Not SerialPort1.IsOpen Then swCOM.Start()
         End Try
     End Sub
 
@@ -136,9 +139,10 @@ Public Class Form1
         Dim getTime As String = ""
         Dim getDate As String = ""
 
-        ' The page fields are read only when a request succeeds; otherwise the local clock is
-        ' used.
-        If CheckForInternetConnection() Then
+        ' The page fields are read only when a request succeeds and the page holds them; otherwise
+        ' the local clock is used.
+        If CheckForInternetConnection() AndAlso WebBrowser1.Document IsNot Nothing AndAlso _
+            WebBrowser1.Document.GetElementById("dd") IsNot Nothing AndAlso WebBrowser1.Document.GetElementById("twd") IsNot Nothing Then
             getDate = WebBrowser1.Document.GetElementById("dd").InnerText
             Dim dt As Date = Date.ParseExact(getDate, "dddd, MMMM d, yyyy", CultureInfo.InvariantCulture)
             getDate = dt.Month & "/" & dt.Day & "/" & dt.Year

@@ -32,11 +32,11 @@ Public Class BaseTests
     End Sub
 
     <Fact>
-    Public Sub ProbeWithoutAnswerEndsInRetry()
+    Public Sub ProbePassesAPortThatWontOpenAndEndsInRetry()
         RunOnUi(Sub()
                     Dim form = Fresh()
-                    StartProbe(form)
-                    Assert.Equal("GP", BaseReads())
+                    StartProbe(form, Path.Combine(Path.GetTempPath(), "taldafen-none0"))
+                    Assert.Equal("GP", BaseReads(10))
                     Pump(Function() form.btnConnect.Text = "Failed. Retry Connection.", 5)
                     Assert.Equal("Failed. Retry Connection.", form.btnConnect.Text)
                     Assert.True(form.btnConnect.Enabled)
@@ -48,9 +48,30 @@ Public Class BaseTests
     Public Sub ClockIsSetAfterTheHandshake()
         RunOnUi(Sub()
                     Dim clockLine As String = Nothing
+                    Dim today = "^" & Text.RegularExpressions.Regex.Escape(Date.Today.Month & "/" & Date.Today.Day & "/" & Date.Today.Year)
                     Connect(clockLine)
-                    Dim today = Date.Today.Month & "/" & Date.Today.Day & "/" & Date.Today.Year
-                    Assert.Matches("^" & Text.RegularExpressions.Regex.Escape(today) & "/\d{1,2}:\d\d:\d\d(:[01]\.)?$", clockLine)
+                    Assert.Matches(today & "/\d{1,2}:\d\d:\d\d(:[01]\.)?$", clockLine)
+
+                    ' The internet answers (a local proxy stands in), but the time page has not loaded.
+                    Dim web As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+                    web.Start()
+                    Task.Run(Sub()
+                                 Do
+                                     Using peer = web.AcceptTcpClient(), stream = peer.GetStream()
+                                         stream.Read(New Byte(4095) {}, 0, 4096)
+                                         stream.Write(Text.Encoding.ASCII.GetBytes("HTTP/1.0 200 OK" & vbCrLf & vbCrLf), 0, 19)
+                                     End Using
+                                 Loop
+                             End Sub)
+                    Dim proxy = Net.WebRequest.DefaultWebProxy
+                    Net.WebRequest.DefaultWebProxy = New Net.WebProxy("http://localhost:" & CType(web.LocalEndpoint, Net.IPEndPoint).Port)
+                    Try
+                        Connect(clockLine)
+                    Finally
+                        Net.WebRequest.DefaultWebProxy = proxy
+                        web.Stop()
+                    End Try
+                    Assert.Matches(today & "/", clockLine)
                 End Sub)
     End Sub
 

@@ -21,7 +21,7 @@ Public Class DeviceTests
                     Assert.Equal("04A1B2C3", AddDevice(form, "Kettle", "04A1B2C3"))
                     Assert.Equal("", form.txtDevName.Text)
                     Assert.False(Global.TaldaFen.My.MyProject.Forms.addDevice.Visible)
-                    AddDevice(form, "Toaster", "0455EE01")
+                    Assert.Equal("0455EE01", AddDevice(form, "Toaster", "0455", "EE01"))
                     Assert.Equal("Kettle,04A1B2C3|Toaster,0455EE01", Items(form))
                 End Sub)
     End Sub

@@ -56,11 +56,12 @@ Public Module Rig
         If cable IsNot Nothing AndAlso Not cable.HasExited Then cable.Kill()
     End Sub
 
-    ''' <summary>Clicks Connect and puts the rig's port in place of the machine's ports in the probe list.</summary>
-    Public Sub StartProbe(ByVal form As Form1)
+    ''' <summary>Clicks Connect and puts the given ports, then the rig's port, in place of the machine's ports in the probe list.</summary>
+    Public Sub StartProbe(ByVal form As Form1, ByVal ParamArray before() As String)
         form.btnConnect.PerformClick()
         Dim ports = CType(GetType(Form1).GetField("comPorts", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form), ArrayList)
         ports.Clear()
+        ports.AddRange(before)
         ports.Add(AppPort)
     End Sub
 
@@ -87,23 +88,25 @@ Public Module Rig
         Return line
     End Function
 
-    ''' <summary>The base writes a line; the port's DataReceived is raised, as Mono never raises it.</summary>
-    Public Sub BaseSends(ByVal form As Form1, ByVal text As String)
-        base.WriteLine(text)
-        Pump(Function() form.SerialPort1.BytesToRead > text.Length, 2)
+    ''' <summary>The base writes a line, or a piece of one; the port's DataReceived is raised, as Mono never raises it.</summary>
+    Public Sub BaseSends(ByVal form As Form1, ByVal text As String, Optional ByVal lineEnd As String = vbLf)
+        base.Write(text & lineEnd)
+        Pump(Function() form.SerialPort1.BytesToRead >= (text & lineEnd).Length, 2)
         Dim args = Activator.CreateInstance(GetType(SerialDataReceivedEventArgs), BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Object() {SerialData.Chars}, Nothing)
         GetType(SerialPort).GetMethod("OnDataReceived", BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {GetType(SerialDataReceivedEventArgs)}, Nothing).Invoke(form.SerialPort1, New Object() {args})
         Pump(Nothing, 0.3)
     End Sub
 
-    ''' <summary>Types a name, clicks Add Device, lets the base send the tag and clicks the dialog's button.
-    ''' Returns what the dialog's tag box showed.</summary>
-    Public Function AddDevice(ByVal form As Form1, ByVal name As String, ByVal tag As String) As String
+    ''' <summary>Types a name, clicks Add Device, lets the base send the tag (in the given pieces) and clicks the
+    ''' dialog's button. Returns what the dialog's tag box showed.</summary>
+    Public Function AddDevice(ByVal form As Form1, ByVal name As String, ByVal ParamArray tag() As String) As String
         Dim dialog = Global.TaldaFen.My.MyProject.Forms.addDevice
         Dim shown As String = Nothing
         form.txtDevName.Text = name
         OnNextTick(Sub()
-                       BaseSends(form, tag)
+                       For piece = 0 To tag.Length - 1
+                           BaseSends(form, tag(piece), If(piece = tag.Length - 1, vbLf, ""))
+                       Next
                        shown = dialog.txtRFID.Text
                        dialog.btnAdd.PerformClick()
                    End Sub)
