@@ -7,7 +7,7 @@ Imports System.Net
 Public Class Form1
     Public serialRecv As String
     Private comPorts As ArrayList = New ArrayList
-    Private comIndex As String
+    Private comIndex As Integer
     Private myDelegate As New myMethodDelegate(AddressOf ShowString)
     Public Delegate Sub myMethodDelegate(ByVal [text] As String)
 
