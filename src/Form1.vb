@@ -134,8 +134,7 @@ Public Class Form1
     ''' <summary>
     ''' Returns "month/day/year/time", with a trailing "am"/"pm" replaced by ":1." or ":0.".
     ''' </summary>
-    Private Function getTimeDateFromBrowser()
-        Dim timeAndDate As String = ""
+    Private Function getTimeDateFromBrowser() As String
         Dim getTime As String = ""
         Dim getDate As String = ""
 
@@ -146,7 +145,7 @@ Public Class Form1
             getDate = WebBrowser1.Document.GetElementById("dd").InnerText
             Dim dt As Date = Date.ParseExact(getDate, "dddd, MMMM d, yyyy", CultureInfo.InvariantCulture)
             getDate = dt.Month & "/" & dt.Day & "/" & dt.Year
-            getTime &= WebBrowser1.Document.GetElementById("twd").InnerText
+            getTime = WebBrowser1.Document.GetElementById("twd").InnerText
             If getTime.EndsWith("am") Then
                 getTime = getTime.Replace("am", ":1.")
             ElseIf getTime.EndsWith("pm") Then
@@ -165,9 +164,7 @@ Public Class Form1
                 getTime = getTime.Replace(" PM", ":0.")
             End If
         End If
-        timeAndDate = getDate & "/" & getTime
-
-        Return timeAndDate
+        Return getDate & "/" & getTime
     End Function
 
     Public Function CheckForInternetConnection() As Boolean
